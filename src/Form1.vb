@@ -210,6 +210,7 @@ Public Class Form1
     End Sub
     Sub Dodaj_OPT_KNT()
         Dim Kontrahent As CDNHeal.Kontrahent
+        Odczytaj_Parametry(True)
         ' FROM and WHERE come verbatim from the registry and are joined into the MySQL query text.
         _DataTable = Tabela_Select_MySQL("*", Rejestr_Odczytaj("TAB_Kontrahenci_FROM").ToString.Trim, Rejestr_Odczytaj("TAB_Kontrahenci_WHERE").ToString.Trim, "", elem_Tablica_Sklepow(0).ToString, elem_Tablica_Sklepow(1).ToString, elem_Tablica_Sklepow(2).ToString, elem_Tablica_Sklepow(3).ToString)
 

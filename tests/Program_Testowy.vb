@@ -62,6 +62,10 @@ Friend Module Program_Testowy
         Return f.Invoke(kod)
     End Function
 
+    Public Sub Na_UI(ByVal f As Control, ByVal kod As Action)
+        f.Invoke(kod)
+    End Sub
+
     ''' <summary>Clicks the button and waits for its handler; a message that waits for an answer fails the test.</summary>
     Public Sub Kliknij(ByVal b As Button)
         Dim ar As IAsyncResult = b.BeginInvoke(New Action(AddressOf b.PerformClick))
