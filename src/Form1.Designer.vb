@@ -30,6 +30,7 @@ Partial Class Form1
         Me.CheckBox_Zakladac_KNT = New System.Windows.Forms.CheckBox()
         Me.Label3 = New System.Windows.Forms.Label()
         Me.Button_Eksport = New System.Windows.Forms.Button()
+        Me.Button_Konfiguracja = New System.Windows.Forms.Button()
         Me.SuspendLayout()
         '
         '_Form_Opcje
@@ -127,11 +128,29 @@ Partial Class Form1
         Me.Button_Eksport.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
         Me.Button_Eksport.UseVisualStyleBackColor = True
         '
+        'Button_Konfiguracja
+        '
+        Me.Button_Konfiguracja.Anchor = CType(((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Button_Konfiguracja.BackgroundImage = CType(resources.GetObject("Button_Konfiguracja.BackgroundImage"), System.Drawing.Image)
+        Me.Button_Konfiguracja.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.Button_Konfiguracja.FlatAppearance.BorderColor = System.Drawing.Color.Blue
+        Me.Button_Konfiguracja.Image = CType(resources.GetObject("Button_Konfiguracja.Image"), System.Drawing.Image)
+        Me.Button_Konfiguracja.Location = New System.Drawing.Point(12, 232)
+        Me.Button_Konfiguracja.Name = "Button_Konfiguracja"
+        Me.Button_Konfiguracja.Size = New System.Drawing.Size(403, 42)
+        Me.Button_Konfiguracja.TabIndex = 96
+        Me.Button_Konfiguracja.Text = "Konfiguracja baz"
+        Me.Button_Konfiguracja.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.Button_Konfiguracja.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.Button_Konfiguracja.UseVisualStyleBackColor = True
+        '
         'Form1
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(427, 258)
+        Me.ClientSize = New System.Drawing.Size(427, 306)
+        Me.Controls.Add(Me.Button_Konfiguracja)
         Me.Controls.Add(Me.Button_Eksport)
         Me.Controls.Add(Me.Button_Importuj)
         Me.Controls.Add(Me.Label3)
@@ -148,6 +167,7 @@ Partial Class Form1
         Me.Controls.SetChildIndex(Me.Label3, 0)
         Me.Controls.SetChildIndex(Me.Button_Importuj, 0)
         Me.Controls.SetChildIndex(Me.Button_Eksport, 0)
+        Me.Controls.SetChildIndex(Me.Button_Konfiguracja, 0)
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
@@ -159,5 +179,6 @@ Partial Class Form1
     Friend WithEvents CheckBox_Zakladac_KNT As System.Windows.Forms.CheckBox
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Public WithEvents Button_Eksport As System.Windows.Forms.Button
+    Public WithEvents Button_Konfiguracja As System.Windows.Forms.Button
 
 End Class

@@ -271,4 +271,9 @@ Public Class Form1
     End Sub
     Private Sub Button_Eksport_Click(sender As Object, e As EventArgs) Handles Button_Eksport.Click
     End Sub
+    Private Sub Button_Konfiguracja_Click(sender As Object, e As EventArgs) Handles Button_Konfiguracja.Click
+        Using f As New Form2
+            f.ShowDialog()
+        End Using
+    End Sub
 End Class

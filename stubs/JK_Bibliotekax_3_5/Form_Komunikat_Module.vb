@@ -43,7 +43,11 @@ Public Module Form_Komunikat_Module
                 x -= 120
             End If
         Next
-        If czekaj Then Return f.ShowDialog()
+        If czekaj Then
+            Using f
+                Return f.ShowDialog()
+            End Using
+        End If
         f.Show()
         Return DialogResult.None
     End Function

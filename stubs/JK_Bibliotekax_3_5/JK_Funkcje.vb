@@ -10,14 +10,14 @@ Public Module JK_Funkcje
         Dim k As Byte() = Encoding.UTF8.GetBytes(IIf(klucz = "", Klucz_Domyslny, klucz))
         Dim b As Byte()
         Try
-            b = IIf(szyfruj, Encoding.UTF8.GetBytes(tekst), Convert.FromBase64String(tekst))
+            b = If(szyfruj, Encoding.UTF8.GetBytes(tekst), Convert.FromBase64String(tekst))
         Catch ex As FormatException
             Return ""
         End Try
         For i As Integer = 0 To b.Length - 1
             b(i) = b(i) Xor k(i Mod k.Length)
         Next
-        Return IIf(szyfruj, Convert.ToBase64String(b), Encoding.UTF8.GetString(b))
+        Return If(szyfruj, Convert.ToBase64String(b), Encoding.UTF8.GetString(b))
     End Function
 
     ''' <summary>The text with the character added at its end, unless it already ends with it.</summary>
