@@ -26,10 +26,11 @@ Friend Module Program_Testowy
     End Function
 
     ''' <summary>Runs the program's entry point and waits for Form1 to finish loading or to show a message.</summary>
-    Public Function Uruchom() As Form1
+    Public Function Uruchom(Optional ByVal do_zaladowania As Boolean = True) As Form1
         Watek = New Thread(Sub() GetType(Form1).Assembly.EntryPoint.Invoke(Nothing, New Object() {New String() {}})) With {.IsBackground = True}
         Watek.SetApartmentState(ApartmentState.STA)
         Watek.Start()
+        If Not do_zaladowania Then Return Nothing
         Czekaj(Function() Okno("Form1") IsNot Nothing AndAlso (Not CType(Okno("Form1"), Form1)._load OrElse Okno("Form_Komunikat") IsNot Nothing))
         Return Okno("Form1")
     End Function

@@ -31,14 +31,25 @@ Public Module JK_Module1
         Return conn
     End Function
 
-    ''' <summary>Reads the connection parameters and connects to the company database: form.Tag is True, or False when it fails.</summary>
+    ''' <summary>
+    ''' Reads the connection parameters and connects to the company database: form.Tag is True. When it
+    ''' can't, it says why and opens the options dialog, then tries once more before form.Tag is False.
+    ''' </summary>
     Public Sub Ustal_Connection(ByVal form As Form)
-        _Serwer_Baza_Akronim = Rejestr_Odczytaj("Serwer_Baza_Akronim").ToString.Trim
-        Try
-            Polaczenie(False).Close()
-            form.Tag = True
-        Catch ex As Exception
-            form.Tag = False
-        End Try
+        For proba As Integer = 1 To 2
+            _Serwer_Baza_Akronim = Rejestr_Odczytaj("Serwer_Baza_Akronim").ToString.Trim
+            Try
+                Polaczenie(False).Close()
+                form.Tag = True
+                Return
+            Catch ex As Exception
+                If proba = 2 Then Exit For
+                JK_Komunikat(_Tlo.bl, _Ikona.error, "Błąd", Komunikat_Podziel("Nie można połączyć się z bazą " & _Serwer_Baza_Akronim & "!||" & ex.Message, "|"), "", _Button_Ikona.ok, "", _Button_Ikona.Brak, True)
+                Using opcje As New Form_Opcje
+                    opcje.Pokaz()
+                End Using
+            End Try
+        Next
+        form.Tag = False
     End Sub
 End Module
