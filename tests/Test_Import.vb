@@ -5,6 +5,7 @@ Public Class Test_Import
     Implements IDisposable
 
     Private ReadOnly f As Form1
+    Private ReadOnly Blad_HASP As String = CDNBase.Application.Blad_HASP
 
     Public Sub New()
         SQL("SCRM", "CREATE OR REPLACE TABLE kontakty (kod1 varchar(30), kod2 varchar(30), nazwa1 varchar(100), nazwa2 varchar(100), nip varchar(20), ulica varchar(50), kod varchar(10), miasto varchar(50), kraj varchar(50), nip_kraj varchar(5), forma varchar(20), waluta varchar(5), kategoria varchar(20))")
@@ -25,7 +26,7 @@ Public Class Test_Import
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        CDNBase.Application.Blad_HASP = "Brak klucza HASP: licencja Optimy niedostępna."
+        CDNBase.Application.Blad_HASP = Blad_HASP
         Module_KNT.__Podmiot_Forma_platnosci = "BRAK"
         Module_KNT.__Podmiot_Domyslna_waluta = "BRAK"
         Module_KNT.__Podmiot_Kategoria_sprzedazy = "BRAK"
@@ -137,7 +138,7 @@ Public Class Test_Import
 
     <Fact>
     Public Sub Blad_HASP_nic_nie_importuje_a_wylogowanie_biegnie()
-        CDNBase.Application.Blad_HASP = "Brak klucza HASP"
+        CDNBase.Application.Blad_HASP = Blad_HASP
         Wiersz("HASP", "Hasp", "5210000051")
         Dim s As String = Importuj()
         Assert.Contains("Brak klucza HASP", s)
