@@ -81,7 +81,6 @@ Friend Module Program_Testowy
         Return Na_UI(f, Function()
                             Dim tekst As String = f.Controls("Label_Tekst").Text
                             CType(f.Controls("Button_" & przycisk), Button).PerformClick()
-                            If Not f.Modal Then f.Close()
                             Return tekst
                         End Function)
     End Function

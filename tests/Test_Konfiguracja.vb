@@ -7,9 +7,9 @@ Public Class Test_Konfiguracja
     Private ReadOnly f As Form1
 
     Public Sub New()
-        SQL("CDN_Firma_Demo", "DELETE FROM JK_OPT2SCRM_KNF")
         Rejestr("MySQL", "localhost;jk_opt2scrm;jk_opt2scrm;SCRM")
         f = Uruchom()
+        SQL("CDN_Firma_Demo", "DELETE FROM JK_OPT2SCRM_KNF") ' the program has made its tables
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -51,6 +51,7 @@ Public Class Test_Konfiguracja
         Na_UI(k, Sub() k.DGV_Ustawienia.Rows(1).Cells("DGV_Ustawienia_Sprzedaz").Value = "kontakty_sprzedaz")
         Na_UI(k, Sub() k.Button_Zapisz.PerformClick())
         Assert.Contains("Zapisano zmiany.", Odpowiedz(1))
+        Assert.Null(Okno("Form_Komunikat"))
         Zamknij_Form2(k)
         k = Otworz()
         Kliknij_Komorke(k, 0, 1)

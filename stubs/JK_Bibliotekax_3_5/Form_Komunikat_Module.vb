@@ -26,7 +26,8 @@ Public Module Form_Komunikat_Module
 
     ''' <summary>
     ''' Shows a dialog; "|" in the text is a line break. Button 1 answers OK, button 2 Cancel; a button
-    ''' shows when it has a text or an icon. With wait True it waits for the answer, else it goes on.
+    ''' shows when it has a text or an icon. With wait True it waits for the answer, else it goes on and
+    ''' a click on a button closes the message.
     ''' </summary>
     Public Function JK_Komunikat(ByVal tlo As _Tlo, ByVal ikona As _Ikona, ByVal tytul As String, ByVal tekst As String, ByVal tekst1 As String, ByVal ikona1 As _Button_Ikona, ByVal tekst2 As String, ByVal ikona2 As _Button_Ikona, ByVal czekaj As Boolean) As DialogResult
         Dim f As New Form With {.Name = "Form_Komunikat", .Text = tytul, .Width = 520, .Height = 260, .FormBorderStyle = FormBorderStyle.FixedDialog,
@@ -48,6 +49,7 @@ Public Module Form_Komunikat_Module
                 Return f.ShowDialog()
             End Using
         End If
+        f.Controls.OfType(Of Button).ToList.ForEach(Sub(b) AddHandler b.Click, Sub() f.Close())
         f.Show()
         Return DialogResult.None
     End Function
