@@ -32,6 +32,7 @@ Public Class Form1
     Public GenerujDokumenty_BLAD As Boolean = False
     Public JK_Progres As New JK_Bibliotekax_3_5.JK_Progres
     Public _load As Boolean = True
+    Private _import As Boolean = False
 
 
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles Me.Load
@@ -47,10 +48,10 @@ Public Class Form1
 
         Dim tab_baza_MySQL As String = Rejestr_Odczytaj("MySQL").ToString.Trim
 
-        ' The placeholder default, an empty value and BRAK in any case all count as "not
-        ' configured". A real value must have four parts (host;user;password;database), because
-        ' Dodaj_OPT_KNT reads indexes 0 to 3.
-        If tab_baza_MySQL <> "host;użytkownik;hasło;nazwa bazy danych" And tab_baza_MySQL <> "" And tab_baza_MySQL.ToUpper <> "BRAK" Then
+        ' The placeholder default, an empty value, BRAK in any case and a value of fewer than four
+        ' parts all count as "not configured". A real value must have four parts
+        ' (host;user;password;database), because Dodaj_OPT_KNT reads indexes 0 to 3.
+        If tab_baza_MySQL <> "host;użytkownik;hasło;nazwa bazy danych" And tab_baza_MySQL <> "" And tab_baza_MySQL.ToUpper <> "BRAK" And tab_baza_MySQL.Split(CChar(";")).Length >= 4 Then
             elem_Tablica_Sklepow = tab_baza_MySQL.Split(CChar(";"))
         Else
             JK_Komunikat(Form_Komunikat_Module._Tlo.Zielone, Form_Komunikat_Module._Ikona.Błąd, "Błąd!", "||Nie ustawiono parametru dostępu do bazy MySQL!||Wymiana danych nie jest możliwa!", "", Form_Komunikat_Module._Button_Ikona.Brak_Ikony, "", Form_Komunikat_Module._Button_Ikona.Zamknij, True)
@@ -199,6 +200,7 @@ Public Class Form1
         Dim sr As New StreamReader(JK_LastChar(My.Application.Info.DirectoryPath, "\") & "sql.txt")
         Dim sql As String = ""
         sql = sr.ReadToEnd
+        sr.Close()
         Dim sql2 As String = ""
         ' The script in sql.txt runs only while table dbo.JK_OPT2SCRM does not exist. Its text is
         ' wrapped in BEGIN/END, so it must be valid inside that block.
@@ -214,7 +216,8 @@ Public Class Form1
         ' FROM and WHERE come verbatim from the registry and are joined into the MySQL query text.
         _DataTable = Tabela_Select_MySQL("*", Rejestr_Odczytaj("TAB_Kontrahenci_FROM").ToString.Trim, Rejestr_Odczytaj("TAB_Kontrahenci_WHERE").ToString.Trim, "", elem_Tablica_Sklepow(0).ToString, elem_Tablica_Sklepow(1).ToString, elem_Tablica_Sklepow(2).ToString, elem_Tablica_Sklepow(3).ToString)
 
-        If _DataTable.Rows.Count > 0 Then
+        ' A failed query has already shown its error and returns Nothing.
+        If _DataTable IsNot Nothing AndAlso _DataTable.Rows.Count > 0 Then
             Form_Status_Dodaj_Opis(IIf(demo, "#C", "") & "Liczba kontrahentów do przeniesienia: " & _DataTable.Rows.Count & IIf(demo, " - wersja DEMO przenosi max 5 kontrahentów.", ""))
             ' One session serves every row of this run.
             Sesja = Login.CreateSession
@@ -262,12 +265,19 @@ Public Class Form1
     End Sub
 
     Private Sub Button_Importuj_Click(sender As Object, e As EventArgs) Handles Button_Importuj.Click
-        If LogowanieAutomatyczne() Then
-            Dodaj_OPT_KNT()
-        End If
-        ' Logout runs whether or not login succeeded, so the lock taken in LogowanieAutomatyczne
-        ' is always attempted to be released.
-        Wylogowanie()
+        ' A click that DoEvents in the import loop lets through while an import runs is ignored.
+        If _import Then Exit Sub
+        _import = True
+        Try
+            If LogowanieAutomatyczne() Then
+                Dodaj_OPT_KNT()
+            End If
+        Finally
+            ' Logout runs whether or not login succeeded or the import threw, so the lock taken in
+            ' LogowanieAutomatyczne is always attempted to be released.
+            Wylogowanie()
+            _import = False
+        End Try
     End Sub
     Private Sub Button_Eksport_Click(sender As Object, e As EventArgs) Handles Button_Eksport.Click
     End Sub

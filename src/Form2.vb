@@ -91,14 +91,18 @@ Public Class Form2
         End If
     End Sub
     Private Sub Button_CheckAll_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button_CheckAll.Click
+        Dim str As String = ""
         For Each tmp As DataGridViewRow In DGV.Rows
             tmp.Cells(0).Value = True
+            str &= IIf(str.Trim <> "", "#", "") & tmp.Cells("DGV_Baza").Value
         Next
+        JK_Rejestry.Rejestr_Zapisz("Wybrane bazy", str)
     End Sub
     Private Sub Button_unCheckAll_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button_unCheckAll.Click
         For Each tmp As DataGridViewRow In DGV.Rows
             tmp.Cells(0).Value = False
         Next
+        JK_Rejestry.Rejestr_Zapisz("Wybrane bazy", "")
     End Sub
 
     Private Sub Button_Kopiuj_Z_Konf_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button_Kopiuj_Z_Konf.Click

@@ -91,6 +91,7 @@ Module Module_KNT
     ' Wczytaj parametry deklaracji eksportu z rejestru Windowsa
     '
     Public Function Odczytaj_Parametry(ByVal Czy_Sprzedaz As Boolean) As Boolean
+        Odczytaj_Parametry = True
         Try
             ' A mapping may list several column names separated by ";". They are kept in order as
             ' an array.
@@ -112,7 +113,7 @@ Module Module_KNT
         __Podmiot_Wartosc = ""
         __Podmiot_Nazwa_Wartosc = ""
 
-        Return True
+        Return Odczytaj_Parametry
     End Function
 
     Public Function Dodaj_KNT_OPT(pom_tab_TraNag_row As DataRow) As Kontrahent
@@ -122,8 +123,8 @@ Module Module_KNT
         rKontrahent = Nothing
         ' The NIP has its spaces and hyphens removed, so "123-456 78-90" becomes "1234567890".
         ' Oddaj_KNT and Uzyj_KNT_Nieokreslony normalize it the same way, and the Knt_Nip lookup
-        ' only matches if all three agree.
-        Dim pom_Nip As String = (pom_tab_TraNag_row(__Nip) & "").ToString.Replace(" ", "").Replace("-", "").Trim
+        ' only matches if all three agree. A NIP mapped to no column (BRAK) counts as empty.
+        Dim pom_Nip As String = (If(__Nip.Trim.ToUpper = "BRAK", "", pom_tab_TraNag_row(__Nip)) & "").ToString.Replace(" ", "").Replace("-", "").Trim
 
         If Form1.CheckBox_Zakladac_KNT.Checked Then
             Try
@@ -251,7 +252,7 @@ Module Module_KNT
         rKontrahent = sesja_KNT.CreateObject("CDN.Kontrahenci").Item("Knt_Kod='!NIEOKREŚLONY!'")
         ' Uses the same normalization as in Dodaj_KNT_OPT, so the generic record carries the NIP
         ' in the form used for lookups.
-        rKontrahent.NipE = (pom_tab_TraNag_row(__Nip) & "").ToString.Replace(" ", "").Replace("-", "").Trim
+        rKontrahent.NipE = (If(__Nip.Trim.ToUpper = "BRAK", "", pom_tab_TraNag_row(__Nip)) & "").ToString.Replace(" ", "").Replace("-", "").Trim
         rKontrahent.Nazwa1 = Mid(__Podmiot_Nazwa_Wartosc, 1, 50)
         rKontrahent.Nazwa2 = Mid(__Podmiot_Nazwa_Wartosc, 51, 50)
         rKontrahent.Nazwa3 = Mid(__Podmiot_Nazwa_Wartosc, 101, 50)
@@ -281,7 +282,7 @@ Module Module_KNT
         Dim rKontrahent As Kontrahent = Nothing
         Dim rKontrahent_new As Kontrahent = New KontrahentClass
         rKontrahent_new = Nothing
-        Dim pom_Nip As String = (pom_tab_TraNag_row(__Nip) & "").ToString.Replace(" ", "").Replace("-", "").Trim
+        Dim pom_Nip As String = (If(__Nip.Trim.ToUpper = "BRAK", "", pom_tab_TraNag_row(__Nip)) & "").ToString.Replace(" ", "").Replace("-", "").Trim
 
         If Form1.RadioButton_Po_Akronimie.Checked Then
             Try

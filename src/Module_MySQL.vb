@@ -7,7 +7,7 @@ Public Module Module_MySQL
         Tabela_Select_MySQL = Nothing
 
         Try
-            Dim conn As New MySqlConnection("Server=" & _serwer & ";User Id=" & _uzytkownik & ";Password=" & _haslo & ";")
+            Using conn As New MySqlConnection("Server=" & _serwer & ";User Id=" & _uzytkownik & ";Password=" & _haslo & ";")
             conn.Open()
             If conn.State = ConnectionState.Open Then
                 conn.ChangeDatabase(_baza)
@@ -23,6 +23,7 @@ Public Module Module_MySQL
                 JK_Komunikat(_Tlo.bl, _Ikona.error, "Błąd", "Nie można połączyć się z bazą " & _baza & " !", "", _Button_Ikona.ok, "", _Button_Ikona.danger, True)
                 Exit Function
             End If
+            End Using
         Catch ex As Exception
             JK_Komunikat(_Tlo.bl, _Ikona.error, "Błąd", Komunikat_Podziel(ex.Message & "||" & _zapytanie, "|"), "", _Button_Ikona.ok, "", _Button_Ikona.danger, True)
         End Try
@@ -32,7 +33,7 @@ Public Module Module_MySQL
         Tabela_WykonajPolecenie_MySQL = Nothing
 
         Try
-            Dim conn As New MySqlConnection("Server=" & _serwer & ";User Id=" & _uzytkownik & ";Password=" & _haslo & ";")
+            Using conn As New MySqlConnection("Server=" & _serwer & ";User Id=" & _uzytkownik & ";Password=" & _haslo & ";")
             conn.Open()
             If conn.State = ConnectionState.Open Then
                 conn.ChangeDatabase(_baza)
@@ -48,6 +49,7 @@ Public Module Module_MySQL
             Else
                 JK_Komunikat(_Tlo.bl, _Ikona.error, "Błąd", "Nie można połączyć się z bazą " & _baza & " !", "", _Button_Ikona.ok, "", _Button_Ikona.danger, True)
             End If
+            End Using
 
         Catch ex As Exception
             JK_Komunikat(_Tlo.bl, _Ikona.error, "Błąd", Komunikat_Podziel(ex.Message & "||" & _Zapytanie, "|"), "", _Button_Ikona.ok, "", _Button_Ikona.danger, True)

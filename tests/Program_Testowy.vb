@@ -67,11 +67,12 @@ Friend Module Program_Testowy
         f.Invoke(kod)
     End Sub
 
-    ''' <summary>Clicks the button and waits for its handler; a message that waits for an answer fails the test.</summary>
+    ''' <summary>Clicks the button and waits for its handler, whose exception it throws; a message that waits for an answer fails the test.</summary>
     Public Sub Kliknij(ByVal b As Button)
         Dim ar As IAsyncResult = b.BeginInvoke(New Action(AddressOf b.PerformClick))
         Czekaj(Function() ar.IsCompleted OrElse Okno("Form_Komunikat") IsNot Nothing)
         If Not ar.IsCompleted Then Throw New Xunit.Sdk.XunitException("Komunikat: " & Odpowiedz(1))
+        b.EndInvoke(ar)
     End Sub
 
     ''' <summary>Waits for a message, answers it with button 1 (OK) or 2 (Cancel) and returns its text.</summary>

@@ -76,6 +76,10 @@ Public Class Test_Import
         Assert.Equal("Beta z o.o.", b.Nazwa1)
         Assert.Equal(1, b.Finalny)
         Assert.DoesNotContain("Dodano kontrahenta", Importuj())
+        Module_KNT.__Nip = "BRAK"
+        Wiersz("BEZ_MAPY", "Gamma", "5210000002")
+        Importuj()
+        Assert.Equal({"", "Gamma z o.o."}, {Znajdz("BEZ_MAPY Sp").NipE, Znajdz("BEZ_MAPY Sp").Nazwa1})
     End Sub
 
     <Fact>
@@ -134,6 +138,35 @@ Public Class Test_Import
         Assert.Contains("Błąd w zapisie konfiguracji pola: Podmiot;", s)
         Assert.False(Na_UI(f, Function() f.Button_Importuj.Enabled))
         Assert.Equal("Drugi z o.o.", Znajdz("5210000042").Nazwa1)
+    End Sub
+
+    <Fact>
+    Public Sub Blad_w_imporcie_albo_w_zapytaniu_a_wylogowanie_biegnie()
+        Module_KNT.__Nip = "nie_ma_takiej"
+        Wiersz("BL1", "Błąd", "5210000061")
+        Dim przed As String = Status()
+        Assert.ThrowsAny(Of Exception)(Sub() Kliknij(f.Button_Importuj))
+        Assert.Contains("Wylogowano z Optimy.", Status().Substring(przed.Length))
+        JK_Bibliotekax_3_5.JK_Rejestry.Rejestr_Zapisz("TAB_Kontrahenci_FROM", "nie_ma_takiej")
+        przed = Status()
+        Dim ar As IAsyncResult = f.BeginInvoke(New Action(AddressOf f.Button_Importuj.PerformClick))
+        Assert.Contains("nie_ma_takiej", Odpowiedz(1))
+        Czekaj(Function() ar.IsCompleted)
+        f.EndInvoke(ar)
+        Assert.Contains("Wylogowano z Optimy.", Status().Substring(przed.Length))
+    End Sub
+
+    <Fact>
+    Public Sub Klikniecie_w_trakcie_importu_nie_zaczyna_drugiego()
+        Wiersz("RAZ", "Raz", "5210000071")
+        Dim przed As String = Status()
+        Na_UI(f, Sub()
+                     f.BeginInvoke(New Action(AddressOf f.Button_Importuj.PerformClick)) ' reaches the loop's DoEvents
+                     f.Button_Importuj.PerformClick()
+                 End Sub)
+        Dim s As String = Status().Substring(przed.Length)
+        Assert.Equal(1, Split(s, "Rozpoczynam logowanie do Optimy").Length - 1)
+        Assert.EndsWith("Wylogowano z Optimy.", s.Trim)
     End Sub
 
     <Fact>

@@ -76,6 +76,10 @@ Public Class Test_Konfiguracja
         Zamknij_Form2(k)
         k = Otworz()
         Assert.Equal({True, True}, Na_UI(k, Function() k.DGV.Rows.Cast(Of DataGridViewRow).Select(Function(r) CBool(r.Cells("DGV_Check").Value)).ToArray))
+        Na_UI(k, Sub() k.Button_unCheckAll.PerformClick())
+        Assert.Equal("", JK_Bibliotekax_3_5.JK_Rejestry.Rejestr_Odczytaj("Wybrane bazy"))
+        Na_UI(k, Sub() k.Button_CheckAll.PerformClick())
+        Assert.Equal("CDN_Firma_Handel#CDN_Firma_Uslugi", JK_Bibliotekax_3_5.JK_Rejestry.Rejestr_Odczytaj("Wybrane bazy"))
         Zamknij_Form2(k)
     End Sub
 End Class

@@ -17,11 +17,14 @@ Public Class Test_Start
     End Sub
 
     <Fact>
-    Public Sub Bez_parametru_MySQL_komunikat_i_przyciski_wylaczone()
-        Rejestr()
-        Dim f As Form1 = Uruchom()
-        Assert.Contains("Nie ustawiono parametru dostępu do bazy MySQL!", Odpowiedz(2))
-        Czekaj(Function() Not f._load)
-        Assert.False(Na_UI(f, Function() f.Button_Importuj.Enabled Or f.Button_Eksport.Enabled))
+    Public Sub Bez_parametru_MySQL_albo_bez_czterech_czesci_komunikat_i_przyciski_wylaczone()
+        For Each wartosci As String() In {New String() {}, New String() {"MySQL", "localhost;jk_opt2scrm"}}
+            Rejestr(wartosci)
+            Dim f As Form1 = Uruchom()
+            Assert.Contains("Nie ustawiono parametru dostępu do bazy MySQL!", Odpowiedz(2))
+            Czekaj(Function() Not f._load)
+            Assert.False(Na_UI(f, Function() f.Button_Importuj.Enabled Or f.Button_Eksport.Enabled))
+            Zamknij()
+        Next
     End Sub
 End Class
