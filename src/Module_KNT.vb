@@ -117,10 +117,9 @@ Module Module_KNT
     End Function
 
     Public Function Dodaj_KNT_OPT(pom_tab_TraNag_row As DataRow) As Kontrahent
-        Dim rKontrahent As Kontrahent = New KontrahentClass
+        Dim rKontrahent As Kontrahent = Nothing
         Dim Kat As Kategoria
         Dim Wal As Waluta
-        rKontrahent = Nothing
         ' The NIP has its spaces and hyphens removed, so "123-456 78-90" becomes "1234567890".
         ' Oddaj_KNT and Uzyj_KNT_Nieokreslony normalize it the same way, and the Knt_Nip lookup
         ' only matches if all three agree. A NIP mapped to no column (BRAK) counts as empty.
@@ -280,53 +279,49 @@ Module Module_KNT
     ''' </summary>
     Public Function Oddaj_KNT(ByVal pom_tab_TraNag_row As DataRow) As Kontrahent
         Dim rKontrahent As Kontrahent = Nothing
-        Dim rKontrahent_new As Kontrahent = New KontrahentClass
-        rKontrahent_new = Nothing
         Dim pom_Nip As String = (If(__Nip.Trim.ToUpper = "BRAK", "", pom_tab_TraNag_row(__Nip)) & "").ToString.Replace(" ", "").Replace("-", "").Trim
 
         If Form1.RadioButton_Po_Akronimie.Checked Then
             Try
                 ' Lookups use Sesja, while creation uses sesja_KNT, so found and created customers
                 ' belong to different sessions.
-                rKontrahent_new = Sesja.CreateObject("CDN.Kontrahenci").Item("Knt_Kod='" & __Podmiot_Wartosc.Trim.Replace("'", "''") & "'")
+                rKontrahent = Sesja.CreateObject("CDN.Kontrahenci").Item("Knt_Kod='" & __Podmiot_Wartosc.Trim.Replace("'", "''") & "'")
             Catch ex As Exception
                 Try
                     If Not pom_Nip = "" Then
                         Form_Status_Dodaj_Opis("#PNie znalazłem po akronimie, szukam kontrahenta po NIP-ie: " & __Podmiot_Wartosc & " , NIP: " & pom_Nip)
-                        rKontrahent_new = Sesja.CreateObject("CDN.Kontrahenci").Item("Knt_Nip='" & pom_Nip.Replace("'", "''") & "'")
+                        rKontrahent = Sesja.CreateObject("CDN.Kontrahenci").Item("Knt_Nip='" & pom_Nip.Replace("'", "''") & "'")
                     Else
                         Form_Status_Dodaj_Opis("#PNie znalazłem po akronimie, NIP jest pusty, zakładam nowego kontrahenta...")
                         ' If Dodaj_KNT_OPT throws here, the catch below calls it a second time for
                         ' the same row.
-                        rKontrahent_new = Dodaj_KNT_OPT(pom_tab_TraNag_row)
+                        rKontrahent = Dodaj_KNT_OPT(pom_tab_TraNag_row)
                     End If
                 Catch exx As Exception
                     Form_Status_Dodaj_Opis("#PNie znalazłem kontrahenta po NIP-ie ani po akronimie, zakładam nowego kontrahenta...")
-                    rKontrahent_new = Dodaj_KNT_OPT(pom_tab_TraNag_row)
+                    rKontrahent = Dodaj_KNT_OPT(pom_tab_TraNag_row)
                 End Try
             End Try
         Else
             Try
                 If Not pom_Nip = "" Then
-                    rKontrahent_new = Sesja.CreateObject("CDN.Kontrahenci").Item("Knt_Nip='" & pom_Nip.Replace("'", "''") & "'")
+                    rKontrahent = Sesja.CreateObject("CDN.Kontrahenci").Item("Knt_Nip='" & pom_Nip.Replace("'", "''") & "'")
                 Else
                     Form_Status_Dodaj_Opis("#PNIP jest pusty, szukam kontrahenta po akronimie: " & __Podmiot_Wartosc & " , NIP: " & pom_Nip)
-                    rKontrahent_new = Sesja.CreateObject("CDN.Kontrahenci").Item("Knt_Kod='" & __Podmiot_Wartosc.Trim.Replace("'", "''") & "'")
+                    rKontrahent = Sesja.CreateObject("CDN.Kontrahenci").Item("Knt_Kod='" & __Podmiot_Wartosc.Trim.Replace("'", "''") & "'")
                 End If
             Catch ex As Exception
                 Try
                     ' When the NIP is empty, the try above already searched by code, so this
                     ' repeats the same code lookup once before creating a customer.
                     Form_Status_Dodaj_Opis("#PNie znalazłem po NIP-ie, szukam kontrahenta po akronimie: " & __Podmiot_Wartosc & " , NIP: " & pom_Nip)
-                    rKontrahent_new = Sesja.CreateObject("CDN.Kontrahenci").Item("Knt_Kod='" & __Podmiot_Wartosc.Trim.Replace("'", "''") & "'")
+                    rKontrahent = Sesja.CreateObject("CDN.Kontrahenci").Item("Knt_Kod='" & __Podmiot_Wartosc.Trim.Replace("'", "''") & "'")
                 Catch exx As Exception
                     Form_Status_Dodaj_Opis("#PNie znalazłem kontrahenta po NIP-ie ani po akronimie, zakładam nowego kontrahenta...")
-                    rKontrahent_new = Dodaj_KNT_OPT(pom_tab_TraNag_row)
+                    rKontrahent = Dodaj_KNT_OPT(pom_tab_TraNag_row)
                 End Try
             End Try
         End If
-
-        rKontrahent = rKontrahent_new
 
         Return rKontrahent
     End Function
