@@ -198,8 +198,7 @@ Public Class Form1
         ' sql.txt must sit in the executable's folder, or the constructor throws before the form
         ' opens.
         Dim sr As New StreamReader(JK_LastChar(My.Application.Info.DirectoryPath, "\") & "sql.txt")
-        Dim sql As String = ""
-        sql = sr.ReadToEnd
+        Dim sql As String = sr.ReadToEnd
         sr.Close()
         Dim sql2 As String = ""
         ' The script in sql.txt runs only while table dbo.JK_OPT2SCRM does not exist. Its text is
@@ -211,7 +210,6 @@ Public Class Form1
         Tabela_WykonajPolecenie(sql2, False)
     End Sub
     Sub Dodaj_OPT_KNT()
-        Dim Kontrahent As CDNHeal.Kontrahent
         Odczytaj_Parametry(True)
         ' FROM and WHERE come verbatim from the registry and are joined into the MySQL query text.
         _DataTable = Tabela_Select_MySQL("*", Rejestr_Odczytaj("TAB_Kontrahenci_FROM").ToString.Trim, Rejestr_Odczytaj("TAB_Kontrahenci_WHERE").ToString.Trim, "", elem_Tablica_Sklepow(0).ToString, elem_Tablica_Sklepow(1).ToString, elem_Tablica_Sklepow(2).ToString, elem_Tablica_Sklepow(3).ToString)
@@ -255,8 +253,7 @@ Public Class Form1
                 ' including button clicks, run mid-loop.
                 My.Application.DoEvents()
 
-                Kontrahent = New CDNHeal.Kontrahent
-                Kontrahent = Oddaj_KNT(row)
+                Oddaj_KNT(row)
             Next
             My.Application.DoEvents()
         End If

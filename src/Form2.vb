@@ -32,7 +32,6 @@ Public Class Form2
                     Try
                         If Array.IndexOf(str, JK_Nothing(X.Cells("DGV_Baza").Value, "").ToString.Trim) > -1 Then X.Cells("DGV_Check").Value = True
                     Catch ex As Exception
-                        Dim tmp As Object = 0
                     End Try
                 Next
             End If
