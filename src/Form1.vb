@@ -52,7 +52,7 @@ Public Class Form1
         ' parts all count as "not configured". A real value must have four parts
         ' (host;user;password;database), because Dodaj_OPT_KNT reads indexes 0 to 3.
         If tab_baza_MySQL <> "host;użytkownik;hasło;nazwa bazy danych" And tab_baza_MySQL <> "" And tab_baza_MySQL.ToUpper <> "BRAK" And tab_baza_MySQL.Split(CChar(";")).Length >= 4 Then
-            elem_Tablica_Sklepow = tab_baza_MySQL.Split(CChar(";"))
+            elem_Baza_MySQL = tab_baza_MySQL.Split(CChar(";"))
         Else
             JK_Komunikat(Form_Komunikat_Module._Tlo.Zielone, Form_Komunikat_Module._Ikona.Błąd, "Błąd!", "||Nie ustawiono parametru dostępu do bazy MySQL!||Wymiana danych nie jest możliwa!", "", Form_Komunikat_Module._Button_Ikona.Brak_Ikony, "", Form_Komunikat_Module._Button_Ikona.Zamknij, True)
             Button_Eksport.Enabled = False
@@ -212,7 +212,7 @@ Public Class Form1
     Sub Dodaj_OPT_KNT()
         Odczytaj_Parametry(True)
         ' FROM and WHERE come verbatim from the registry and are joined into the MySQL query text.
-        _DataTable = Tabela_Select_MySQL("*", Rejestr_Odczytaj("TAB_Kontrahenci_FROM").ToString.Trim, Rejestr_Odczytaj("TAB_Kontrahenci_WHERE").ToString.Trim, "", elem_Tablica_Sklepow(0).ToString, elem_Tablica_Sklepow(1).ToString, elem_Tablica_Sklepow(2).ToString, elem_Tablica_Sklepow(3).ToString)
+        _DataTable = Tabela_Select_MySQL("*", Rejestr_Odczytaj("TAB_Kontrahenci_FROM").ToString.Trim, Rejestr_Odczytaj("TAB_Kontrahenci_WHERE").ToString.Trim, "", elem_Baza_MySQL(0), elem_Baza_MySQL(1), elem_Baza_MySQL(2), elem_Baza_MySQL(3))
 
         ' A failed query has already shown its error and returns Nothing.
         If _DataTable IsNot Nothing AndAlso _DataTable.Rows.Count > 0 Then

@@ -18,7 +18,7 @@ Module Module_KNT
     Public _DataTable As New DataTable
 
     Public Podmioty As Object
-    Public elem_Tablica_Sklepow() As String
+    Public elem_Baza_MySQL() As String
     Public excelConnection As OleDbConnection
     Public connectionString As String
 
