@@ -46,7 +46,7 @@ Namespace CDNBase
             Select Case nazwa
                 Case "CDN.Kontrahenci"
                     Return New Kolekcja(Of Kontrahent)(Baza.Kontrahenci, Function(k, pole) If(pole = "Knt_Kod", k.Akronim, If(pole = "Knt_Nip", k.NipE, Nothing)),
-                        Function(k) Pobrane.AddItem(k.Kopia()), Function() Dodane.AddItem(New KontrahentClass))
+                        Function(k) Pobrane.AddItem(k.Kopia()), Function() Dodane.AddItem(New Kontrahent))
                 Case "CDN.Kategorie"
                     Return New Kolekcja(Of Kategoria)(Baza.Kategorie, Function(k, pole) If(pole = "Kat_KodSzczegol", k.KodSzczegol, Nothing), Function(k) k, Function() New Kategoria)
                 Case "CDN.FormyPlatnosci"
@@ -109,7 +109,7 @@ Namespace CDNBase
 
     ''' <summary>What a new Optima company holds that the program looks up, and what was saved since.</summary>
     Friend Module Baza
-        Friend ReadOnly Kontrahenci As New List(Of Kontrahent) From {New KontrahentClass With {.ID = 1, .Akronim = "!NIEOKREŚLONY!", .Nazwa1 = "!NIEOKREŚLONY!", .Finalny = 1}}
+        Friend ReadOnly Kontrahenci As New List(Of Kontrahent) From {New Kontrahent With {.ID = 1, .Akronim = "!NIEOKREŚLONY!", .Nazwa1 = "!NIEOKREŚLONY!", .Finalny = 1}}
         Friend ReadOnly Kategorie As New List(Of Kategoria) From {New Kategoria With {.KodSzczegol = "HANDEL"}, New Kategoria With {.KodSzczegol = "USŁUGI"}}
         Friend ReadOnly FormyPlatnosci As New List(Of FormaPlatnosci) From {New FormaPlatnosci With {.Nazwa = "gotówka"}, New FormaPlatnosci With {.Nazwa = "przelew"}, New FormaPlatnosci With {.Nazwa = "karta"}}
         Friend ReadOnly Waluty As New List(Of Waluta) From {New Waluta With {.Symbol = "PLN"}, New Waluta With {.Symbol = "EUR"}, New Waluta With {.Symbol = "USD"}}

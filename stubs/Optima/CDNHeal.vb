@@ -33,10 +33,6 @@ Namespace CDNHeal
         End Function
     End Class
 
-    Public Class KontrahentClass
-        Inherits Kontrahent
-    End Class
-
     Public Class Adres
         Public Property Ulica As String = ""
         Public Property KodPocztowyZKreska As String = ""
